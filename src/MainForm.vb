@@ -47,7 +47,7 @@ Public Class MainForm
             Dim sPathName As String = "handgps.ini"
             If System.IO.File.Exists(sPathName) Then
                 Dim sFileData As String = ""
-                Dim sr As New System.IO.StreamReader(sPathName)
+                Using sr As New System.IO.StreamReader(sPathName)
 
                 'parse the settings data
                 While sr.Peek >= 0
@@ -88,8 +88,8 @@ Public Class MainForm
                     End If
                 End While
 
-                'close the filehandler
-                sr.Close()
+                'close the filehandler, also when a value fails to convert
+                End Using
             End If
             Return True
         Catch ex As Exception
@@ -155,13 +155,13 @@ Public Class MainForm
     End Sub
 
     Private Sub WritePDBValue(ByVal Value As String)
-        ' iRecLen must fit in a Byte, so Value needs 2 to 257 characters. Otherwise the conversion
+        ' iRecLen must fit in a Byte, so Value needs 1 to 256 characters. Otherwise the conversion
         ' throws.
-        Dim iRecLen As Byte = Value.Length - 2
-        ' bData holds Value.Length + 2 bytes: the first Value.Length - 1 characters, one zero
-        ' byte, then FF FF. For "ABCD" it is 41 42 43 00 FF FF and iRecLen is 2.
-        Dim bData(Value.Length + 1) As Byte
-        Array.Copy(System.Text.Encoding.ASCII.GetBytes(Value), 0, bData, 0, Value.Length - 1)
+        Dim iRecLen As Byte = Value.Length - 1
+        ' bData holds Value.Length + 3 bytes: the characters of Value, one zero byte, then FF FF.
+        ' For "ABCD" it is 41 42 43 44 00 FF FF and iRecLen is 3.
+        Dim bData(Value.Length + 2) As Byte
+        Array.Copy(System.Text.Encoding.ASCII.GetBytes(Value), 0, bData, 0, Value.Length)
         bData(bData.Length - 1) = &HFF
         bData(bData.Length - 2) = &HFF
 
@@ -296,7 +296,7 @@ Public Class MainForm
                 OpenNETCF.Windows.Forms.Clipboard.SetClipboardText(String.Concat(sClipboardText))
             End If
         ElseIf AppSettings.WriteTo = WriteMethod.ToPdb Then
-
+            WritePDBValue(oGPSDetails.Longitude & "," & oGPSDetails.Latitude & "," & oGPSDetails.MSL_Altitude.ToString)
         End If
 
         oGPSDetails.SatelliteCount = GPSParserClass.GGA.SatelliteCount
