@@ -83,21 +83,25 @@ Public Class GPSParserClass
         If tokens(0) <> "$GPGGA" Then Exit Sub ' invalid line
         If tokens.Length <> 15 Then Exit Sub ' invalid line
         With GPSParserClass.mInternal
-          .mGGA_UTC_Time = New Date(1900, 1, 1, tokens(1).Substring(0, 2), tokens(1).Substring(2, 2), tokens(1).Substring(4, 2))
-          .mGGA_Local_Time = DateTime.FromFileTime(.mGGA_UTC_Time.Ticks)
+          ' A receiver without a fix leaves the time and position fields empty: the time is then
+          ' kept, the position stored empty. The sentence has no date, so today's UTC date is used.
+          If tokens(1).Length > 0 Then .mGGA_UTC_Time = Date.UtcNow.Date.Add(New TimeSpan(tokens(1).Substring(0, 2), tokens(1).Substring(2, 2), tokens(1).Substring(4, 2)))
+          .mGGA_Local_Time = DateTime.FromFileTime(.mGGA_UTC_Time.ToFileTimeUtc)
           .mGGA_Latitude = tokens(2)
-          .mGGA_Latitude = Math.Round(Fix(.mGGA_Latitude / 100) + (.mGGA_Latitude / 100 - Fix(.mGGA_Latitude / 100)) * 100 / 60, 6) & Chr(176)
+          If tokens(2).Length > 0 Then .mGGA_Latitude = Math.Round(Fix(.mGGA_Latitude / 100) + (.mGGA_Latitude / 100 - Fix(.mGGA_Latitude / 100)) * 100 / 60, 6) & Chr(176)
           .mGGA_Latitude_hemisphere = tokens(3)
           .mGGA_Longitude = tokens(4)
-          .mGGA_Longitude = Math.Round(Fix(.mGGA_Longitude / 100) + (.mGGA_Longitude / 100 - Fix(.mGGA_Longitude / 100)) * 100 / 60, 6) & Chr(176)
+          If tokens(4).Length > 0 Then .mGGA_Longitude = Math.Round(Fix(.mGGA_Longitude / 100) + (.mGGA_Longitude / 100 - Fix(.mGGA_Longitude / 100)) * 100 / 60, 6) & Chr(176)
           .mGGA_Longitude_hemisphere = tokens(5)
           .mGGA_PositionFix = Val(tokens(6))
           .mGGA_SatelliteCount = Val(tokens(7))
           .mGGA_Horizontal_Dilution = Val(tokens(8))
           .mGGA_MSL_Altitude = Val(tokens(9))
           .mGGA_Geoidal_height = Val(tokens(11))
-          .mGGA_Ref_StationID = Val(tokens(13))
-          .mGGA_Checksum = tokens(14)
+          .mGGA_RTCM_DataAge = Val(tokens(13))
+          ' The last field is the station ID, then "*" and the checksum.
+          .mGGA_Ref_StationID = Val(tokens(14))
+          .mGGA_Checksum = tokens(14).Substring(tokens(14).IndexOf("*") + 1)
         End With
       Catch
         Throw New Exception("GGA Error - String Format Incorrect")
@@ -282,7 +286,8 @@ Public Class GPSParserClass
         With GPSParserClass.mInternal
           intTotal = Val(tokens(1))
           If intTotal > 0 Then
-            Select Case intTotal
+            ' Sentence 2 of a message starts at its 5th satellite, sentence 3 at its 9th.
+            Select Case Val(tokens(2))
               Case 1 : startToken = 0
               Case 2 : startToken = 4
               Case 3 : startToken = 8

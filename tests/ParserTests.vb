@@ -21,11 +21,14 @@ Public Class ParserTests
         Assert.Equal("48.117333°", GPSParserClass.GGA.Latitude)
     End Sub
 
+    ''' <summary>Each satellite is numbered by its place in the whole message, over all its sentences.</summary>
     <Fact>
-    Public Sub GsvReadsTheSatellitesOfOneSentence()
-        GPSParserClass.GSV.ParseString("$GPGSV,1,1,04,01,20,083,46,02,17,308,41,12,07,344,39,14,22,228,45*7C")
-        Assert.Equal({"1 20 83", "2 17 308", "12 7 344", "14 22 228"},
-                     GPSParserClass.GSV.SatelliteData.Cast(Of GPSParserClass.GSV.SatelliteDataClass)().Select(Function(Data) Data.PrnNo & " " & Data.Elevation & " " & Data.Azimuth))
+    Public Sub GsvReadsTheSatellitesOfEachSentenceOfAMessage()
+        Dim Satellites As Func(Of String()) = Function() GPSParserClass.GSV.SatelliteData.Cast(Of GPSParserClass.GSV.SatelliteDataClass)().Select(Function(Data) Data.Index & ": " & Data.PrnNo & " " & Data.Elevation & " " & Data.Azimuth).ToArray()
+        GPSParserClass.GSV.ParseString("$GPGSV,2,1,05,01,20,083,46,02,17,308,41,12,07,344,39,14,22,228,45*7E")
+        Assert.Equal({"1: 1 20 83", "2: 2 17 308", "3: 12 7 344", "4: 14 22 228"}, Satellites())
+        GPSParserClass.GSV.ParseString("$GPGSV,2,2,05,25,30,300,38*4A")
+        Assert.Equal({"5: 25 30 300"}, Satellites())
     End Sub
 
     <Fact>

@@ -67,16 +67,27 @@ Public Class TrackingTests
         Tick()
         Assert.Equal({"8", "10.2 km/h", "54.7 deg", "0.9m", "545.4m", "11.516667°E", "48.1173°N"},
                      {Form.lblSatellites.Text, Form.lblSpeed.Text, Form.lblDirection.Text, Form.lblAccuracy.Text, Form.lblAltitude.Text, Form.lblLongitude.Text, Form.lblLatitude.Text})
-        Assert.Equal(TimeZone.CurrentTimeZone.ToLocalTime(New Date(1900, 1, 1, 12, 35, 19)).ToString("HH:mm:ss "), Form.lblTime.Text)
+        Assert.Equal(Date.UtcNow.Date.Add(New TimeSpan(12, 35, 19)).ToLocalTime().ToString("HH:mm:ss "), Form.lblTime.Text)
     End Sub
 
     <Fact>
     Public Sub WithoutAFixTheReadoutShowsNoTrackingAndZeros()
+        Dim NoTracking() As String = {"No Tracking", "0", "0", "0", "0", "0", "0", "00:00:00"}
+        Dim Readout As Func(Of String()) = Function() {Form.lblSatellites.Text, Form.lblSpeed.Text, Form.lblDirection.Text, Form.lblAccuracy.Text, Form.lblAltitude.Text, Form.lblLongitude.Text, Form.lblLatitude.Text, Form.lblTime.Text}
         Form.lblSpeed.Text = "10.2 km/h"
         Form.lblTime.Text = "12:35:19"
         Tick()
-        Assert.Equal({"No Tracking", "0", "0", "0", "0", "0", "0", "00:00:00"},
-                     {Form.lblSatellites.Text, Form.lblSpeed.Text, Form.lblDirection.Text, Form.lblAccuracy.Text, Form.lblAltitude.Text, Form.lblLongitude.Text, Form.lblLatitude.Text, Form.lblTime.Text})
+        Assert.Equal(NoTracking, Readout())
+        ' The sample's first group, then two seconds of a receiver that has lost its fix: it sends
+        ' its sentences with the time and position fields empty.
+        Dim Sample As String = File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "sample.nmea"))
+        Dim Parser As GPSParserClass = CType(Field("GPS"), GPSParserClass)
+        Parser.RawGpsData = Sample.Substring(0, Sample.IndexOf("$GPGGA", 1))
+        Tick()
+        Assert.Equal("8", Form.lblSatellites.Text)
+        Parser.RawGpsData = String.Concat(Enumerable.Repeat("$GPGGA,,,,,,0,00,99.99,,,,,,*48" & vbCrLf & "$GPGSV,1,1,00*79" & vbCrLf & "$GPVTG,,T,,M,,N,,K*4E" & vbCrLf, 2))
+        Tick()
+        Assert.Equal(NoTracking, Readout())
     End Sub
 
     <Fact>
