@@ -365,9 +365,12 @@ Public Class MainForm
 
     Private Sub SetupGDI()
 
+        ' The previous start's drawing surface and buffer are released first.
+        Me.DisposeGDI()
+        If Not Buffer Is Nothing Then Buffer.Dispose()
         Buffer = New Bitmap(pnlCompass.Size.Width, pnlCompass.Size.Height)
         Me.GDI = Graphics.FromImage(Buffer)
-        GDI.FillRectangle(New SolidBrush(Color.White), 0, 0, Buffer.Width, Buffer.Height)
+        GDI.FillRectangle(Brushes.White, 0, 0, Buffer.Width, Buffer.Height)
         GDI.DrawImage(pnlCompass.Image, 0, 0)
 
         ' The shadow buffer is created only once, so trails survive a stop and a restart. Buffer
@@ -403,23 +406,28 @@ Public Class MainForm
         ' Subtracting 90 turns compass bearings into screen angles, so 0 (north) points up and 90
         ' (east) points right. Mod keeps the sign of a negative value, which Cos and Sin accept.
         Azimuth = (Azimuth - 90) Mod 360
-        ' The plot centre is (45,45) and each degree of elevation moves 2 pixels out. For example,
-        ' elevation 10 and azimuth 90 give (65,45), and elevation 10 and azimuth 0 give (45,25).
-        Dim iFixX As Integer = 45 + Elevation * Math.Cos(Azimuth * PI / 180) * 2
-        Dim iFixY As Integer = 45 + Elevation * Math.Sin(Azimuth * PI / 180) * 2
+        ' The plot centre (45,45) is the zenith, and each degree below it moves half a pixel out, to
+        ' the horizon 45 pixels away. For example, elevation 10 and azimuth 90 give (85,45), and
+        ' elevation 10 and azimuth 0 give (45,5).
+        Dim iFixX As Integer = 45 + (90 - Elevation) * Math.Cos(Azimuth * PI / 180) / 2
+        Dim iFixY As Integer = 45 + (90 - Elevation) * Math.Sin(Azimuth * PI / 180) / 2
 
         If DrawShadowLayer Is Nothing Then
-            GDI.FillEllipse(New SolidBrush(DrawColor), iFixX, iFixY, 3, 3)
-            GDI.DrawEllipse(New Pen(Color.Black), iFixX, iFixY, 3, 3)
+            Using Marker As New SolidBrush(DrawColor)
+                GDI.FillEllipse(Marker, iFixX, iFixY, 3, 3)
+            End Using
+            GDI.DrawEllipse(Pens.Black, iFixX, iFixY, 3, 3)
 
             If AppSettings.SatelliteLabels Then
                 ' The label is drawn 2 pixels below the top of the marker.
-                GDI.DrawString(PRN.ToString, New Font("Tahoma", 8, FontStyle.Regular), New SolidBrush(Color.Blue), iFixX, iFixY + 2)
+                Using LabelFont As New Font("Tahoma", 8, FontStyle.Regular)
+                    GDI.DrawString(PRN.ToString, LabelFont, Brushes.Blue, iFixX, iFixY + 2)
+                End Using
             End If
         Else
             ' This 2x2 dot sits inside the 3x3 live marker, one pixel in. DrawColor is not used on
             ' this path.
-            DrawShadowLayer.FillEllipse(New SolidBrush(Color.DarkGray), iFixX + 1, iFixY + 1, 2, 2)
+            DrawShadowLayer.FillEllipse(Brushes.DarkGray, iFixX + 1, iFixY + 1, 2, 2)
         End If
     End Sub
 

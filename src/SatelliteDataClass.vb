@@ -83,9 +83,9 @@ Public Class SatelliteDataClass
     ''' </summary>
     Public ReadOnly Property Color() As Color
         Get
-            ' PRN must be between 1 and 34, as the array has 34 entries; any other PRN throws
-            ' IndexOutOfRangeException here.
-            Return SatelliteColors(_PRN - 1)
+            ' A PRN past 34, such as an augmentation satellite's, starts the 34 entries over, and
+            ' PRN 0 takes the last.
+            Return SatelliteColors((_PRN + SatelliteColors.Length - 1) Mod SatelliteColors.Length)
         End Get
     End Property
 

@@ -101,6 +101,11 @@ Public Class TrackingTests
         Click("mmiCompassPRN_Click")
         Tick()
         Assert.DoesNotContain(Color.FromArgb(Color.Blue.ToArgb()), Colours("Buffer"))
+        ' A satellite overhead is drawn at the centre (45,45), whatever its PRN: 120 is an
+        ' augmentation satellite's.
+        GPSParserClass.GSV.ParseString("$GPGSV,1,1,01,120,90,000,40*4D")
+        Tick()
+        Assert.Equal(Color.Red.ToArgb(), CType(Field("Buffer"), Bitmap).GetPixel(46, 46).ToArgb())
     End Sub
 
     <Fact>
