@@ -129,6 +129,8 @@ Public Class MainForm
     Private Sub StartTracking()
         Me.SerialPort.PortOpen = True
         If Me.SerialPort.PortOpen Then
+            ' The two minutes without data that stop tracking count from this start.
+            oLastDataReceivedTime = DateTime.Now
             Me.AppStatus = AppStatus.Started
             mmiSetAppStatus.Text = "Stop"
             tmrRefresh.Enabled = True

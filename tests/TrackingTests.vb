@@ -58,6 +58,12 @@ Public Class TrackingTests
         Tick()
         Assert.False(Port.PortOpen)
         Assert.Equal("Start", Form.mmiSetAppStatus.Text)
+        ' The two minutes count from a new start, not from the data before the stop, even while the
+        ' receiver has sent nothing yet.
+        File.WriteAllText("COM4", "")
+        Click("mmiStart_Click")
+        Tick()
+        Assert.True(Port.PortOpen)
     End Sub
 
     ''' <summary>The GGA position ddmm.mmmm is shown in degrees, its UTC time in local time.</summary>
