@@ -59,27 +59,23 @@ Public Class MainForm
                         If sArray.Length = 2 Then
                             Select Case sArray(0)
                                 Case "port"
-                                    Dim dPort As Double = 0
-                                    dPort = Val(sArray(1))
+                                    Dim dPort As Double = Val(sArray(1))
                                     ' A port outside 1 to 8 leaves the previous setting.
                                     If dPort >= 1 And dPort <= 8 Then AppSettings.CommPort = dPort
                                 Case "bitrate"
                                     Dim dBitRate As Double = Val(sArray(1))
                                     If dBitRate > 0 Then AppSettings.BitRate = dBitRate
                                 Case "writeto"
-                                    Dim dWriteMethod As Double = Val(sArray(1))
-                                    AppSettings.WriteTo = dWriteMethod
+                                    AppSettings.WriteTo = Val(sArray(1))
                                 Case "clipboardinterval"
                                     ' A non-numeric interval, or a non-Boolean trails or labels
                                     ' value, throws. The handler then reports the error and
                                     ' returns False, which disables the GPS menu.
                                     AppSettings.ClipBoardInterval = CInt(sArray(1))
                                 Case "trails"
-                                    Dim TrailsEnabled As Boolean = CBool(sArray(1))
-                                    AppSettings.SatelliteTrails = TrailsEnabled
+                                    AppSettings.SatelliteTrails = CBool(sArray(1))
                                 Case "labels"
-                                    Dim LabelsEnabled As Boolean = CBool(sArray(1))
-                                    AppSettings.SatelliteLabels = LabelsEnabled
+                                    AppSettings.SatelliteLabels = CBool(sArray(1))
                                 Case "key"
                                     AppSettings.Key = sArray(1)
                             End Select
