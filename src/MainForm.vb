@@ -516,13 +516,12 @@ Public Class MainForm
     End Sub
 
     Private Sub mmiCompassTrails_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mmiCompassTrails.Click
-        ' Xor True toggles the check.
-        mmiCompassTrails.Checked = mmiCompassTrails.Checked Xor True
+        mmiCompassTrails.Checked = Not mmiCompassTrails.Checked
         AppSettings.SatelliteTrails = mmiCompassTrails.Checked
     End Sub
 
     Private Sub mmiCompassPRN_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mmiCompassPRN.Click
-        mmiCompassPRN.Checked = mmiCompassPRN.Checked Xor True
+        mmiCompassPRN.Checked = Not mmiCompassPRN.Checked
         AppSettings.SatelliteLabels = mmiCompassPRN.Checked
     End Sub
 
