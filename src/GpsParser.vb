@@ -42,8 +42,8 @@ Public Class GPSParserClass
     If Data.IndexOf(BeginningToken) < 0 Then Return ""
     Dim mToken As String = Data.Substring(Data.IndexOf(BeginningToken))
     m_RawGpsData = mToken
-    If mToken.IndexOf(ChrW(13)) > 0 Then
-      mToken = mToken.Substring(0, mToken.IndexOf(ChrW(13)))
+    If mToken.IndexOf(ControlChars.Cr) > 0 Then
+      mToken = mToken.Substring(0, mToken.IndexOf(ControlChars.Cr))
       m_RawGpsData = m_RawGpsData.Substring(mToken.Length)
       Return mToken
     End If
